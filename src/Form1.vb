@@ -31,6 +31,7 @@ Public Class Form1
             Else
                 ldapValue = objCrypt.Decrypt(regkey.GetValue("LDAP") & "", "lanvavia")
             End If
+            regkey.Close()
 
             Try
                 adoConn = 1
@@ -88,32 +89,37 @@ Public Class Form1
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        adoConn = 1
-        Dim regkey As RegistryKey
-        Dim key As String = "Software\Wow6432Node\Ixdenex\WebSlip"
+        Try
+            adoConn = 1
+            Dim regkey As RegistryKey
+            Dim key As String = "Software\Wow6432Node\Ixdenex\WebSlip"
 
-        ' CreateSubKey opens the key or creates it; writing under LocalMachine needs administrator
-        ' rights.
-        regkey = Registry.LocalMachine.CreateSubKey(key)
-        Dim objCrypt As New MyCrypt
-        Dim Server, Database, Uid, Pwd, ldapValue As String
-        Server = objCrypt.Encrypt(Trim(zkServer.Text) & "")
-        Database = objCrypt.Encrypt(Trim(zkDatabase.Text) & "")
-        Uid = objCrypt.Encrypt(Trim(zkUser.Text) & "")
-        Pwd = objCrypt.Encrypt(Trim(zkPWD.Text) & "")
-        ldapValue = objCrypt.Encrypt(Trim(zkLDAP.Text) & "")
-        regkey.SetValue("ServerName", Server)
-        regkey.SetValue("DatabaseName", Database)
-        regkey.SetValue("UserID", Uid)
-        regkey.SetValue("Password", Pwd)
-        ' Written unencrypted so that LoadRegisty skips decryption for it.
-        If zkLDAP.Text = "" Then
-            regkey.SetValue("LDAP", "")
-        Else
-            regkey.SetValue("LDAP", ldapValue)
-        End If
+            ' CreateSubKey opens the key or creates it; writing under LocalMachine needs administrator
+            ' rights.
+            regkey = Registry.LocalMachine.CreateSubKey(key)
+            Dim objCrypt As New MyCrypt
+            Dim Server, Database, Uid, Pwd, ldapValue As String
+            Server = objCrypt.Encrypt(Trim(zkServer.Text) & "")
+            Database = objCrypt.Encrypt(Trim(zkDatabase.Text) & "")
+            Uid = objCrypt.Encrypt(Trim(zkUser.Text) & "")
+            Pwd = objCrypt.Encrypt(Trim(zkPWD.Text) & "")
+            ldapValue = objCrypt.Encrypt(Trim(zkLDAP.Text) & "")
+            regkey.SetValue("ServerName", Server)
+            regkey.SetValue("DatabaseName", Database)
+            regkey.SetValue("UserID", Uid)
+            regkey.SetValue("Password", Pwd)
+            ' Written unencrypted so that LoadRegisty skips decryption for it.
+            If zkLDAP.Text = "" Then
+                regkey.SetValue("LDAP", "")
+            Else
+                regkey.SetValue("LDAP", ldapValue)
+            End If
+            regkey.Close()
 
-        MessageBox.Show("บันทึกการติดตั้งค่า เรียบร้อย", "ข้อความ", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            MessageBox.Show("บันทึกการติดตั้งค่า เรียบร้อย", "ข้อความ", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Catch ex As Exception
+            MessageBox.Show("Error:" & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
 
     End Sub
 

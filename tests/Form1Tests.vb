@@ -82,6 +82,23 @@ Public Class Form1Tests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub SaveThatTheRegistryRefusesShowsTheError()
+        ' A file where the key's folder goes makes the store refuse the write, as it does for a
+        ' user without rights to it (the tests may run as root, who passes any folder's rights).
+        Dim folder As String = Path.Combine(Environment.GetEnvironmentVariable("MONO_REGISTRY_PATH"), "LocalMachine", "software", "wow6432node", "ixdenex")
+        Directory.CreateDirectory(folder)
+        File.WriteAllText(Path.Combine(folder, "webslip"), "")
+        Try
+            Using form As New Form1
+                Captions(AddressOf form.Show)
+                Assert.Equal({"Error"}, Captions(Sub() Click(form, "Button1")))
+            End Using
+        Finally
+            File.Delete(Path.Combine(folder, "webslip"))
+        End Try
+    End Sub
+
     <Theory>
     <InlineData("secret", "Success")>
     <InlineData("wrong", "Error")>
