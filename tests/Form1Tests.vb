@@ -87,15 +87,16 @@ Public Class Form1Tests
         ' A file where the key's folder goes makes the store refuse the write, as it does for a
         ' user without rights to it (the tests may run as root, who passes any folder's rights).
         Dim folder As String = Path.Combine(Environment.GetEnvironmentVariable("MONO_REGISTRY_PATH"), "LocalMachine", "software", "wow6432node", "ixdenex")
+        Dim blocker As String = Path.Combine(folder, "webslip")
         Directory.CreateDirectory(folder)
-        File.WriteAllText(Path.Combine(folder, "webslip"), "")
+        File.WriteAllText(blocker, "")
         Try
             Using form As New Form1
                 Captions(AddressOf form.Show)
                 Assert.Equal({"Error"}, Captions(Sub() Click(form, "Button1")))
             End Using
         Finally
-            File.Delete(Path.Combine(folder, "webslip"))
+            File.Delete(blocker)
         End Try
     End Sub
 
