@@ -27,14 +27,14 @@ Partial Class Form1
         Me.Label1 = New System.Windows.Forms.Label
         Me.Label4 = New System.Windows.Forms.Label
         Me.Label3 = New System.Windows.Forms.Label
-        Me.zkServer = New System.Windows.Forms.TextBox
-        Me.zkDatabase = New System.Windows.Forms.TextBox
-        Me.zkUser = New System.Windows.Forms.TextBox
-        Me.zkPWD = New System.Windows.Forms.TextBox
+        Me.txtServer = New System.Windows.Forms.TextBox
+        Me.txtDatabase = New System.Windows.Forms.TextBox
+        Me.txtUser = New System.Windows.Forms.TextBox
+        Me.txtPWD = New System.Windows.Forms.TextBox
         Me.Button3 = New System.Windows.Forms.Button
         Me.Button1 = New System.Windows.Forms.Button
         Me.Button2 = New System.Windows.Forms.Button
-        Me.zkLDAP = New System.Windows.Forms.TextBox
+        Me.txtLDAP = New System.Windows.Forms.TextBox
         Me.Label5 = New System.Windows.Forms.Label
         Me.SuspendLayout()
         '
@@ -78,34 +78,34 @@ Partial Class Form1
         Me.Label3.TabIndex = 26
         Me.Label3.Text = "User ID"
         '
-        'zkServer
+        'txtServer
         '
-        Me.zkServer.Location = New System.Drawing.Point(102, 16)
-        Me.zkServer.Name = "zkServer"
-        Me.zkServer.Size = New System.Drawing.Size(229, 20)
-        Me.zkServer.TabIndex = 0
+        Me.txtServer.Location = New System.Drawing.Point(102, 16)
+        Me.txtServer.Name = "txtServer"
+        Me.txtServer.Size = New System.Drawing.Size(229, 20)
+        Me.txtServer.TabIndex = 0
         '
-        'zkDatabase
+        'txtDatabase
         '
-        Me.zkDatabase.Location = New System.Drawing.Point(102, 40)
-        Me.zkDatabase.Name = "zkDatabase"
-        Me.zkDatabase.Size = New System.Drawing.Size(229, 20)
-        Me.zkDatabase.TabIndex = 1
+        Me.txtDatabase.Location = New System.Drawing.Point(102, 40)
+        Me.txtDatabase.Name = "txtDatabase"
+        Me.txtDatabase.Size = New System.Drawing.Size(229, 20)
+        Me.txtDatabase.TabIndex = 1
         '
-        'zkUser
+        'txtUser
         '
-        Me.zkUser.Location = New System.Drawing.Point(102, 64)
-        Me.zkUser.Name = "zkUser"
-        Me.zkUser.Size = New System.Drawing.Size(229, 20)
-        Me.zkUser.TabIndex = 2
+        Me.txtUser.Location = New System.Drawing.Point(102, 64)
+        Me.txtUser.Name = "txtUser"
+        Me.txtUser.Size = New System.Drawing.Size(229, 20)
+        Me.txtUser.TabIndex = 2
         '
-        'zkPWD
+        'txtPWD
         '
-        Me.zkPWD.Location = New System.Drawing.Point(102, 88)
-        Me.zkPWD.Name = "zkPWD"
-        Me.zkPWD.PasswordChar = Global.Microsoft.VisualBasic.ChrW(42)
-        Me.zkPWD.Size = New System.Drawing.Size(229, 20)
-        Me.zkPWD.TabIndex = 3
+        Me.txtPWD.Location = New System.Drawing.Point(102, 88)
+        Me.txtPWD.Name = "txtPWD"
+        Me.txtPWD.PasswordChar = Global.Microsoft.VisualBasic.ChrW(42)
+        Me.txtPWD.Size = New System.Drawing.Size(229, 20)
+        Me.txtPWD.TabIndex = 3
         '
         'Button3
         '
@@ -143,12 +143,12 @@ Partial Class Form1
         Me.Button2.Text = "ปิด"
         Me.Button2.UseVisualStyleBackColor = False
         '
-        'zkLDAP
+        'txtLDAP
         '
-        Me.zkLDAP.Location = New System.Drawing.Point(102, 114)
-        Me.zkLDAP.Name = "zkLDAP"
-        Me.zkLDAP.Size = New System.Drawing.Size(229, 20)
-        Me.zkLDAP.TabIndex = 28
+        Me.txtLDAP.Location = New System.Drawing.Point(102, 114)
+        Me.txtLDAP.Name = "txtLDAP"
+        Me.txtLDAP.Size = New System.Drawing.Size(229, 20)
+        Me.txtLDAP.TabIndex = 28
         '
         'Label5
         '
@@ -166,15 +166,15 @@ Partial Class Form1
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.Color.Honeydew
         Me.ClientSize = New System.Drawing.Size(346, 242)
-        Me.Controls.Add(Me.zkLDAP)
+        Me.Controls.Add(Me.txtLDAP)
         Me.Controls.Add(Me.Label5)
         Me.Controls.Add(Me.Button2)
         Me.Controls.Add(Me.Button1)
         Me.Controls.Add(Me.Button3)
-        Me.Controls.Add(Me.zkPWD)
-        Me.Controls.Add(Me.zkUser)
-        Me.Controls.Add(Me.zkDatabase)
-        Me.Controls.Add(Me.zkServer)
+        Me.Controls.Add(Me.txtPWD)
+        Me.Controls.Add(Me.txtUser)
+        Me.Controls.Add(Me.txtDatabase)
+        Me.Controls.Add(Me.txtServer)
         Me.Controls.Add(Me.Label2)
         Me.Controls.Add(Me.Label1)
         Me.Controls.Add(Me.Label4)
@@ -194,14 +194,14 @@ Partial Class Form1
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents Label4 As System.Windows.Forms.Label
     Friend WithEvents Label3 As System.Windows.Forms.Label
-    Friend WithEvents zkServer As System.Windows.Forms.TextBox
-    Friend WithEvents zkDatabase As System.Windows.Forms.TextBox
-    Friend WithEvents zkUser As System.Windows.Forms.TextBox
-    Friend WithEvents zkPWD As System.Windows.Forms.TextBox
+    Friend WithEvents txtServer As System.Windows.Forms.TextBox
+    Friend WithEvents txtDatabase As System.Windows.Forms.TextBox
+    Friend WithEvents txtUser As System.Windows.Forms.TextBox
+    Friend WithEvents txtPWD As System.Windows.Forms.TextBox
     Friend WithEvents Button3 As System.Windows.Forms.Button
     Friend WithEvents Button1 As System.Windows.Forms.Button
     Friend WithEvents Button2 As System.Windows.Forms.Button
-    Friend WithEvents zkLDAP As System.Windows.Forms.TextBox
+    Friend WithEvents txtLDAP As System.Windows.Forms.TextBox
     Friend WithEvents Label5 As System.Windows.Forms.Label
 
 End Class

@@ -62,14 +62,14 @@ Public Class Form1
             ' If reading fails, the boxes get the module fields as they already were, which are
             ' empty on a first run.
             LoadRegisty()
-            zkServer.Text = TSVName
-            zkDatabase.Text = TDBName
-            zkUser.Text = TUID
-            zkPWD.Text = TPW
-            zkLDAP.Text = LDAP
+            txtServer.Text = TSVName
+            txtDatabase.Text = TDBName
+            txtUser.Text = TUID
+            txtPWD.Text = TPW
+            txtLDAP.Text = LDAP
         Catch exObj As Exception
             MessageBox.Show("กรุณาตั้งค่าฐานข้อมูล", "ข้อความ", MessageBoxButtons.OK, MessageBoxIcon.Information)
-            zkServer.Focus()
+            txtServer.Focus()
         End Try
     End Sub
 
@@ -77,7 +77,7 @@ Public Class Form1
         Try
             ' Values are not trimmed here as they are when saving, so the tested values can differ
             ' from the saved ones by surrounding spaces.
-            sqlcon = "server=" & zkServer.Text & ";database=" & zkDatabase.Text & ";uid=" & zkUser.Text & ";pwd=" & zkPWD.Text & ""
+            sqlcon = "server=" & txtServer.Text & ";database=" & txtDatabase.Text & ";uid=" & txtUser.Text & ";pwd=" & txtPWD.Text & ""
             Dim connectionSql As New SqlConnection(sqlcon)
             connectionSql.Open()
             connectionSql.Close()
@@ -99,17 +99,17 @@ Public Class Form1
             regkey = Registry.LocalMachine.CreateSubKey(key)
             Dim objCrypt As New MyCrypt
             Dim Server, Database, Uid, Pwd, ldapValue As String
-            Server = objCrypt.Encrypt(Trim(zkServer.Text) & "")
-            Database = objCrypt.Encrypt(Trim(zkDatabase.Text) & "")
-            Uid = objCrypt.Encrypt(Trim(zkUser.Text) & "")
-            Pwd = objCrypt.Encrypt(Trim(zkPWD.Text) & "")
-            ldapValue = objCrypt.Encrypt(Trim(zkLDAP.Text) & "")
+            Server = objCrypt.Encrypt(Trim(txtServer.Text) & "")
+            Database = objCrypt.Encrypt(Trim(txtDatabase.Text) & "")
+            Uid = objCrypt.Encrypt(Trim(txtUser.Text) & "")
+            Pwd = objCrypt.Encrypt(Trim(txtPWD.Text) & "")
+            ldapValue = objCrypt.Encrypt(Trim(txtLDAP.Text) & "")
             regkey.SetValue("ServerName", Server)
             regkey.SetValue("DatabaseName", Database)
             regkey.SetValue("UserID", Uid)
             regkey.SetValue("Password", Pwd)
             ' Written unencrypted so that LoadRegisty skips decryption for it.
-            If zkLDAP.Text = "" Then
+            If txtLDAP.Text = "" Then
                 regkey.SetValue("LDAP", "")
             Else
                 regkey.SetValue("LDAP", ldapValue)

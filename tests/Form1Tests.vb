@@ -60,11 +60,11 @@ Public Class Form1Tests
     Public Sub SavedSettingsAreEncryptedAndShownAtTheNextStart(ByVal ldap As String)
         Using form As New Form1
             Captions(AddressOf form.Show)
-            Box(form, "zkServer").Text = " db.local "
-            Box(form, "zkDatabase").Text = "webdb"
-            Box(form, "zkUser").Text = "sa"
-            Box(form, "zkPWD").Text = "รหัสลับ"
-            Box(form, "zkLDAP").Text = ldap
+            Box(form, "txtServer").Text = " db.local "
+            Box(form, "txtDatabase").Text = "webdb"
+            Box(form, "txtUser").Text = "sa"
+            Box(form, "txtPWD").Text = "รหัสลับ"
+            Box(form, "txtLDAP").Text = ldap
             Assert.Equal({"ข้อความ"}, Captions(Sub() Click(form, "Button1")))
         End Using
 
@@ -74,11 +74,11 @@ Public Class Form1Tests
 
         Using form As New Form1
             Assert.Empty(Captions(AddressOf form.Show))
-            Assert.Equal("db.local", Box(form, "zkServer").Text)
-            Assert.Equal("webdb", Box(form, "zkDatabase").Text)
-            Assert.Equal("sa", Box(form, "zkUser").Text)
-            Assert.Equal("รหัสลับ", Box(form, "zkPWD").Text)
-            Assert.Equal(ldap, Box(form, "zkLDAP").Text)
+            Assert.Equal("db.local", Box(form, "txtServer").Text)
+            Assert.Equal("webdb", Box(form, "txtDatabase").Text)
+            Assert.Equal("sa", Box(form, "txtUser").Text)
+            Assert.Equal("รหัสลับ", Box(form, "txtPWD").Text)
+            Assert.Equal(ldap, Box(form, "txtLDAP").Text)
         End Using
     End Sub
 
@@ -108,10 +108,10 @@ Public Class Form1Tests
         Try
             Using form As New Form1
                 Captions(AddressOf form.Show)
-                Box(form, "zkServer").Text = "localhost," & CType(server.LocalEndpoint, IPEndPoint).Port
-                Box(form, "zkDatabase").Text = "webdb"
-                Box(form, "zkUser").Text = "sa"
-                Box(form, "zkPWD").Text = password
+                Box(form, "txtServer").Text = "localhost," & CType(server.LocalEndpoint, IPEndPoint).Port
+                Box(form, "txtDatabase").Text = "webdb"
+                Box(form, "txtUser").Text = "sa"
+                Box(form, "txtPWD").Text = password
                 Assert.Equal({caption}, Captions(Sub() Click(form, "Button3")))
             End Using
         Finally
