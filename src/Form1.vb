@@ -44,7 +44,6 @@ Public Class Form1
             TPW = Pwd
             LDAP = ldapValue
 
-            Dim TTimeout As Integer = 50
             ' sqlcon is module-wide; the test button also overwrites it with unsaved form values.
             sqlcon = "server=" & TSVName & ";database=" & TDBName & ";uid=" & TUID & ";pwd=" & TPW & ""
         Catch ex As Exception
